@@ -26,7 +26,7 @@ Public Class frmStart
         Dim compacProc As Process
         Dim myMapi As Microsoft.Win32.RegistryKey
 
-        sPath = System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase
+        sPath = New Uri(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath
         Dim myFpath As System.IO.FileInfo
         myFpath = New System.IO.FileInfo(sPath)
 

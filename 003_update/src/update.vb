@@ -7,7 +7,7 @@ Imports System.ComponentModel
 Partial Public Class update
     Inherits System.Windows.Forms.Form
 
-    Public AppPath As String = Assembly.GetExecutingAssembly.GetName().CodeBase
+    Public AppPath As String = New Uri(Assembly.GetExecutingAssembly.GetName().CodeBase).LocalPath
     Public xmlLanUrlSet As String = (New FileInfo(AppPath)).DirectoryName & "\lgui.dll"
     Public xmlFileUrlSet As String = (New FileInfo(AppPath)).DirectoryName & "\mobyset.dll"
     Public updatePath As String = "http://downloads.example/mobile/update/"
@@ -19,7 +19,7 @@ Partial Public Class update
     Dim lblText As String
 
     Public Shared Sub Main(ByVal cmdArgs As String())
-        Dim AppPath As String = Assembly.GetExecutingAssembly.GetName().CodeBase
+        Dim AppPath As String = New Uri(Assembly.GetExecutingAssembly.GetName().CodeBase).LocalPath
         Dim xmlLanUrlSet As String = (New FileInfo(AppPath)).DirectoryName & "\lgui.dll"
         Dim xmlFileUrlSet As String = (New FileInfo(AppPath)).DirectoryName & "\mobyset.dll"
         Dim args, lang, lblText, verzija As String

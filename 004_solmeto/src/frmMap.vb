@@ -42,7 +42,7 @@ Public Class frmMap
     Public city As String
     Public region As String
     Public enterLoc As String
-    Public AppPath As String = System.Reflection.Assembly.GetExecutingAssembly().GetName.CodeBase
+    Public AppPath As String = New Uri(System.Reflection.Assembly.GetExecutingAssembly().GetName.CodeBase).LocalPath
     Public xmlFileUrl As String = New IO.FileInfo(AppPath).DirectoryName & "\lgui.dll"
 
     ''' <summary>

@@ -24,7 +24,7 @@ Public Class frmSettings
     Public channelOk As String
     Public channelNotOk As String
 
-    Public AppPath As String = [Assembly].GetExecutingAssembly().GetName().CodeBase
+    Public AppPath As String = New Uri([Assembly].GetExecutingAssembly().GetName().CodeBase).LocalPath
 
     Public commingFromMap As Boolean
 

@@ -9,7 +9,7 @@ Public Class prerun
     ''' blocks until that form closes.
     ''' </summary>
     Public Shared Sub Main()
-        Dim instalationPath As String = System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase
+        Dim instalationPath As String = New Uri(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath
         ' FileInfo needs CodeBase to be a plain file path.
         Dim fix As New FileInfo(instalationPath)
         Dim rootPath As String = fix.DirectoryName & "\" ' locirani path

@@ -1,0 +1,127 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports NUnit.Framework
+
+''' <summary>
+''' Runs the programs from the folder beside the test assembly, with the stand-ins that tests/run
+''' starts, and drives their forms on the threads their own starts run them on.
+''' </summary>
+Public MustInherit Class ProgramTest
+
+    Public Shared ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
+    Public Shared ReadOnly Repo As String = Path.GetFullPath(Folder & "../../")
+    Public Shared ReadOnly DeviceLog As String = Environment.GetEnvironmentVariable("DEVICE_LOG")
+
+    ''' <summary>Lays down the shipped mobyset.dll and lgui.dll, with the given settings changed.</summary>
+    Public Shared Sub Settings(ByVal ParamArray pairs() As String)
+        File.Copy(Repo & "004_solmeto/src/lgui.dll", Folder & "lgui.dll", True)
+        Dim ds As New DataSet
+        ds.ReadXml(Repo & "004_solmeto/src/mobyset.dll")
+        For i As Integer = 0 To pairs.Length - 1 Step 2
+            ds.Tables("settings").Rows(0)(pairs(i)) = pairs(i + 1)
+        Next
+        ds.WriteXml(Folder & "mobyset.dll")
+        File.WriteAllText(DeviceLog, "")
+    End Sub
+
+    Public Shared Function Setting(ByVal name As String) As String
+        Dim ds As New DataSet
+        ds.ReadXml(Folder & "mobyset.dll")
+        Return ds.Tables("settings").Rows(0)(name).ToString()
+    End Function
+
+    ''' <summary>Runs a program's entry point on a thread of its own, as its start does.</summary>
+    Public Shared Function Start(ByVal entry As ThreadStart) As Thread
+        Dim t As New Thread(entry)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        Return t
+    End Function
+
+    Public Shared Function Until(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 30) As Boolean
+        Dim limit As Date = Now.AddSeconds(seconds)
+        Do
+            Try
+                If condition() Then Return True
+            Catch ex As Exception
+            End Try
+            Thread.Sleep(100)
+        Loop While Now < limit
+        Return False
+    End Function
+
+    Private Shared Function Open(ByVal typeName As String) As Form
+        For Each f As Form In Application.OpenForms
+            If f.GetType().Name = typeName AndAlso Not f.IsDisposed AndAlso f.Visible Then Return f
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The open form of that type, once it has loaded.</summary>
+    Public Shared Function Find(Of T As Form)() As T
+        Dim found As Form = Nothing
+        Assert.IsTrue(Until(Function()
+                              found = Open(GetType(T).Name)
+                              Return found IsNot Nothing AndAlso found.IsHandleCreated
+                          End Function), GetType(T).Name & " did not open")
+        Thread.Sleep(300)
+        Return CType(found, T)
+    End Function
+
+    Public Shared Function Ui(Of R)(ByVal f As Form, ByVal fn As Func(Of R)) As R
+        Return CType(f.Invoke(fn), R)
+    End Function
+
+    ''' <summary>Clicks a control on its form's thread, without waiting for what the click opens.</summary>
+    Public Shared Sub Click(ByVal c As Control)
+        c.BeginInvoke(New Action(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})))
+    End Sub
+
+    ''' <summary>Answers the message box the program shows and returns its caption and text.</summary>
+    Public Shared Function Answer(ByVal result As DialogResult) As String
+        Dim box As Form = Nothing
+        Assert.IsTrue(Until(Function()
+                              box = Open("MessageBoxForm")
+                              Return box IsNot Nothing
+                          End Function), "no message box")
+        Dim text As String = box.Text & ": " & CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+        box.Invoke(New Action(Sub() box.DialogResult = result))
+        Until(Function() box.IsDisposed OrElse Not box.Visible, 5)
+        Return text
+    End Function
+
+    ''' <summary>Whether a program of this folder was started; it is ended at once.</summary>
+    Public Shared Function Started(ByVal exe As String, Optional ByVal seconds As Integer = 20) As Boolean
+        Return Until(Function()
+                         For Each dir As String In Directory.GetDirectories("/proc")
+                             Dim cmd As String = ""
+                             Try
+                                 cmd = File.ReadAllText(dir & "/cmdline").Replace(ChrW(0), " ")
+                             Catch ex As Exception
+                             End Try
+                             If cmd.Contains(exe) AndAlso cmd.Contains(Folder.TrimEnd("/"c)) Then
+                                 Process.GetProcessById(CInt(Path.GetFileName(dir))).Kill()
+                                 Return True
+                             End If
+                         Next
+                         Return False
+                     End Function, seconds)
+    End Function
+
+    Public Shared Function Logged(ByVal text As String, Optional ByVal seconds As Integer = 20) As Boolean
+        Return Until(Function() File.ReadAllText(DeviceLog).Contains(text), seconds)
+    End Function
+
+    ''' <summary>Closes what a test left open.</summary>
+    <TearDown>
+    Public Sub CloseForms()
+        For Each f As Form In New ArrayList(Application.OpenForms)
+            Try
+                f.Invoke(New Action(AddressOf f.Close))
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
+End Class
