@@ -119,9 +119,10 @@ Public MustInherit Class ProgramTest
     Public Sub CloseForms()
         For Each f As Form In New ArrayList(Application.OpenForms)
             Try
-                f.Invoke(New Action(AddressOf f.Close))
+                f.BeginInvoke(New Action(AddressOf f.Close))
             Catch ex As Exception
             End Try
         Next
+        Until(Function() Application.OpenForms.Count = 0, 5)
     End Sub
 End Class

@@ -42,6 +42,7 @@ Module StubServer
             For Each line As String In lines
                 If line.StartsWith("Host:", StringComparison.OrdinalIgnoreCase) Then host = line.Substring(5).Trim()
                 If line.StartsWith("Content-Length:", StringComparison.OrdinalIgnoreCase) Then length = CInt(line.Substring(15).Trim())
+                If line.StartsWith("Expect: 100-continue", StringComparison.OrdinalIgnoreCase) Then stream.Write(Encoding.ASCII.GetBytes("HTTP/1.1 100 Continue" & vbCrLf & vbCrLf), 0, 25)
             Next
             Dim body(length - 1) As Byte
             Dim got As Integer = 0
@@ -65,6 +66,14 @@ Module StubServer
             Dim replyHead() As Byte = Encoding.ASCII.GetBytes(reply)
             stream.Write(replyHead, 0, replyHead.Length)
             stream.Write(answer, 0, answer.Length)
+            ' let the client read the whole answer before the connection goes
+            client.Client.Shutdown(SocketShutdown.Send)
+            client.ReceiveTimeout = 2000
+            Try
+                While stream.ReadByte() >= 0
+                End While
+            Catch ex As IOException
+            End Try
         End Using
     End Sub
 
