@@ -201,7 +201,7 @@ Public Class frmType1
 
         lblTitle.Text = nazivTocke
         txt_Tekst.Text = dot("text").ToString
-        If dot("picture").ToString <> "" Then PictureBox_main_image.Image = slika(dot("picture").ToString)
+        PictureBox_main_image.Image = If(dot("picture").ToString <> "", slika(dot("picture").ToString), Nothing)
 
         ' vrste medija, kao sto ih galerije razvrstavaju
         Dim imaSlika, imaVideo, imaZvuk As Boolean
