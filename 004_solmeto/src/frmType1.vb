@@ -160,13 +160,13 @@ Public Class frmType1
         Dim pos As New GPS_POSITION
         pos.dwVersion = 1
         pos.dwSize = Marshal.SizeOf(pos)
-        If GPSGetPosition(hGPS, pos, 500000, 0) <> 0 Or (pos.dwValidFields And (GPS_VALID_LATITUDE Or GPS_VALID_LONGITUDE)) <> (GPS_VALID_LATITUDE Or GPS_VALID_LONGITUDE) Then
+        Dim fix As Boolean = GPSGetPosition(hGPS, pos, 500000, 0) = 0 And (pos.dwValidFields And (GPS_VALID_LATITUDE Or GPS_VALID_LONGITUDE)) = (GPS_VALID_LATITUDE Or GPS_VALID_LONGITUDE)
+        lbl_Tsat.Text = lblSatellites & " " & pos.dwSatelliteCount
+        If Not fix Then
             ' nema pozicije: stanje pracenja
-            lbl_Tsat.Text = lblSatellites & " " & pos.dwSatelliteCount
             lbl_Tsat.Refresh()
             Exit Sub
         End If
-        lbl_Tsat.Text = lblSatellites & " " & pos.dwSatelliteCount
         current_x = fu.decimalSepTocka(pos.dblLatitude.ToString(CultureInfo.InvariantCulture))
         current_y = fu.decimalSepTocka(pos.dblLongitude.ToString(CultureInfo.InvariantCulture))
 
@@ -174,9 +174,7 @@ Public Class frmType1
             Dim gps As New appType1.Gps_info
             Dim dt As DataTable = gps.Data(current_x, current_y, CInt(lang), fu.decimalSepTocka(bigRange), fu.decimalSepTocka(bigRange)).Tables(0)
             gps.Dispose()
-            If dt.Rows.Count > 0 Then
-                If CInt(dt.Rows(0).Item(0)) <> zadnja_tocka Then Prikazi_tocku(CInt(dt.Rows(0).Item(0)))
-            End If
+            If dt.Rows.Count > 0 AndAlso CInt(dt.Rows(0).Item(0)) <> zadnja_tocka Then Prikazi_tocku(CInt(dt.Rows(0).Item(0)))
         Catch ex As Exception
             ' servis nije dostupan: pracenje ide dalje
         End Try
