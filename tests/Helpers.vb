@@ -110,6 +110,12 @@ Public MustInherit Class ProgramTest
                      End Function, seconds)
     End Function
 
+    ''' <summary>Whether a solmeto.exe of this folder was started and its main form ticks (its light
+    ''' line, with lightOn "true"); it is ended then.</summary>
+    Public Shared Function MainFormStarted() As Boolean
+        Return Logged("light: idle timer reset", 40) And Started("solmeto.exe")
+    End Function
+
     Public Shared Function Logged(ByVal text As String, Optional ByVal seconds As Integer = 20) As Boolean
         Return Until(Function() File.ReadAllText(DeviceLog).Contains(text), seconds)
     End Function

@@ -11,7 +11,7 @@ Public Class LauncherTests
 
     <Test>
     Public Sub Prerun_first_start_without_the_runtime_starts_the_installer_then_the_next_start_goes_on()
-        Settings("firstTime", "true")
+        Settings("firstTime", "true", "version", "3", "lightOn", "true")
         ForgetRuntime()
         Dim t = Start(AddressOf Global.prerun.frmStart.main)
         StringAssert.StartsWith("Check CF: It looks that CF v3.5 is not installed", Answer(DialogResult.OK))
@@ -20,30 +20,31 @@ Public Class LauncherTests
         Assert.IsFalse(Started("solmeto.exe", 2))
 
         Global.prerun.frmStart.main()
-        Assert.IsTrue(Started("solmeto.exe"))
+        Assert.IsTrue(MainFormStarted())
     End Sub
 
     <Test>
     Public Sub Prerun_later_start_starts_solmeto_at_once()
-        Settings("firstTime", "false")
+        Settings("firstTime", "false", "version", "3", "lightOn", "true")
         ForgetRuntime()
         Global.prerun.frmStart.main()
-        Assert.IsTrue(Started("solmeto.exe"))
+        Assert.IsTrue(MainFormStarted())
     End Sub
 
     <Test>
     Public Sub Res_restarts_solmeto_and_exits()
+        Settings("firstTime", "false", "version", "3", "lightOn", "true")
         Dim t = Start(AddressOf Global.res.LauncherForm.Main)
-        Assert.IsTrue(Started("solmeto.exe"))
+        Assert.IsTrue(MainFormStarted())
         Assert.IsTrue(t.Join(10000))
     End Sub
 
     <Test>
     Public Sub Update_ends_the_caller_downloads_the_newer_files_and_stores_the_version()
-        Settings("version", "1")
+        Settings("version", "1", "firstTime", "false", "lightOn", "true")
         Dim caller = Process.Start("sleep", "60")
         Dim t = Start(Sub() Global.update.update.Main(New String() {caller.Id.ToString()}))
-        Assert.IsTrue(Started("solmeto.exe", 60))
+        Assert.IsTrue(MainFormStarted())
         Assert.IsTrue(caller.HasExited)
         Assert.AreEqual("3", Setting("version"))
         Assert.AreEqual("Help, version 3.", File.ReadAllText(Folder & "help_en.txt").Trim())

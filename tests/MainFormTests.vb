@@ -203,9 +203,10 @@ Public Class MainFormTests
         Menu(f, f.mi_Settings)
         s = Find(Of Global.solmeto.frmSettings)()
         Assert.AreEqual("KOD123|Privatni", Ui(s, Function() s.cb_publicChannel.Text & "|" & s.cb_GUI.Text))
+        s.Invoke(New Action(Sub() s.cbLight.Checked = True))
         Click(s.btnSave)
         Answer(DialogResult.Yes)
-        Assert.IsTrue(Started("res.exe"))
+        Assert.IsTrue(MainFormStarted())
     End Sub
 
     <Test>
