@@ -42,7 +42,7 @@ Public Class MainFormTests
         Dim f = Solmeto(New String() {"- - 2", "- - 2", "- - 3", PlaceOne, PlaceOne, PlaceTwo}, "firstTime", "true")
         Assert.IsTrue(Until(Function() Ui(f, Function() f.pb_Search.Visible AndAlso f.lbl_Tsat.Text = "Sateliti: 2")))
         Assert.AreEqual("false", Setting("firstTime"))
-        Assert.AreEqual(Color.FromArgb(255, 204, 0).ToArgb(), Ui(f, Function() f.lblTitle.ForeColor.ToArgb()))
+        Assert.AreEqual(Color.FromArgb(204, 51, 0).ToArgb(), Ui(f, Function() f.lblTitle.ForeColor.ToArgb()))
 
         Assert.IsTrue(Shown(f, "Trg bana Jelačića"))
         Assert.AreEqual("Glavni zagrebački trg.", Ui(f, Function() f.txt_Tekst.Text))
@@ -128,8 +128,7 @@ Public Class MainFormTests
         Dim g = Find(Of Global.solmeto.frmGallery_Video)()
         Assert.AreEqual("trg.mpg", Ui(g, Function() Items(g.ListView1.Items)))
         Click(g.pb_Play)
-        Assert.IsTrue(Logged("wmplayer: "))
-        StringAssert.Contains("trg.mpg", File.ReadAllText(DeviceLog))
+        Assert.IsTrue(Logged("wmplayer: /trg.mpg, 15 bytes"))
         Assert.IsTrue(File.Exists("/trg.mpg"))
         g.Invoke(New Action(AddressOf g.Close))
         Assert.IsFalse(File.Exists("/trg.mpg"))
@@ -153,7 +152,8 @@ Public Class MainFormTests
 
     <Test>
     Public Sub Map_lists_the_places_around_shows_a_picked_one_finds_a_typed_place_and_gives_tracking_back()
-        Dim f = Solmeto(New String() {"45.8134 15.9784 5"})
+        Dim here As String = "45.8134 15.9784 5"
+        Dim f = Solmeto(New String() {here, here, here, here})
         Assert.IsTrue(Shown(f, "Trg bana Jelačića"))
         Menu(f, f.mi_Map)
         Dim map = Find(Of Global.solmeto.frmMap)()
@@ -165,6 +165,8 @@ Public Class MainFormTests
         map.Invoke(New Action(Sub() map.cmb_Lista_lokacija.SelectedIndex = 1))
         Assert.IsTrue(Shown(f, "Katedrala"))
         Assert.IsTrue(Ui(f, Function() f.MinimizeBox))
+        map.Invoke(New Action(Sub() map.cmb_Lista_lokacija.SelectedIndex = 0))
+        Assert.IsTrue(Shown(f, "Trg bana Jelačića"))
 
         map.Invoke(New Action(Sub() map.TextBox1.Text = "Split"))
         Click(map.pbGo)
@@ -175,6 +177,7 @@ Public Class MainFormTests
 
         map.Invoke(New Action(AddressOf map.Close))
         Assert.AreEqual("False True True False", Ui(f, Function() String.Join(" ", f.MinimizeBox, f.Timer1.Enabled, f.pb_Search.Visible, f.lblTitle.Visible)))
+        Assert.IsTrue(Shown(f, "Trg bana Jelačića"))
     End Sub
 
     <Test>

@@ -162,19 +162,17 @@ Public Class frmType1
         pos.dwSize = Marshal.SizeOf(pos)
         Dim fix As Boolean = GPSGetPosition(hGPS, pos, 500000, 0) = 0 And (pos.dwValidFields And (GPS_VALID_LATITUDE Or GPS_VALID_LONGITUDE)) = (GPS_VALID_LATITUDE Or GPS_VALID_LONGITUDE)
         lbl_Tsat.Text = lblSatellites & " " & pos.dwSatelliteCount
-        If Not fix Then
-            ' nema pozicije: stanje pracenja
-            lbl_Tsat.Refresh()
-            Exit Sub
-        End If
-        current_x = fu.decimalSepTocka(pos.dblLatitude.ToString(CultureInfo.InvariantCulture))
-        current_y = fu.decimalSepTocka(pos.dblLongitude.ToString(CultureInfo.InvariantCulture))
+        lbl_Tsat.Refresh()
+        ' nema pozicije: stanje pracenja
+        If Not fix Then Exit Sub
+        current_x = pos.dblLatitude.ToString(CultureInfo.InvariantCulture)
+        current_y = pos.dblLongitude.ToString(CultureInfo.InvariantCulture)
 
         Try
             Dim gps As New appType1.Gps_info
             Dim dt As DataTable = gps.Data(current_x, current_y, CInt(lang), fu.decimalSepTocka(bigRange), fu.decimalSepTocka(bigRange)).Tables(0)
             gps.Dispose()
-            If dt.Rows.Count > 0 AndAlso CInt(dt.Rows(0).Item(0)) <> zadnja_tocka Then Prikazi_tocku(CInt(dt.Rows(0).Item(0)))
+            If dt.Rows.Count > 0 AndAlso (CInt(dt.Rows(0).Item(0)) <> zadnja_tocka OrElse pb_Search.Visible) Then Prikazi_tocku(CInt(dt.Rows(0).Item(0)))
         Catch ex As Exception
             ' servis nije dostupan: pracenje ide dalje
         End Try
@@ -198,6 +196,7 @@ Public Class frmType1
         Media_array = dot("mediaList").ToString
 
         lblTitle.Text = nazivTocke
+        lblTitle.Refresh()
         txt_Tekst.Text = dot("text").ToString
         PictureBox_main_image.Image = If(dot("picture").ToString <> "", slika(dot("picture").ToString), Nothing)
 

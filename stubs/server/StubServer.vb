@@ -62,7 +62,7 @@ Module StubServer
                 answer = Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body><soap:Fault><faultcode>soap:Server</faultcode><faultstring>" & SecurityElement(ex.Message) & "</faultstring></soap:Fault></soap:Body></soap:Envelope>")
             End Try
             Console.WriteLine(parts(0) & " " & url.ToString() & " " & status)
-            Dim reply As String = "HTTP/1.1 " & status & If(status = 200, " OK", " Error") & vbCrLf & "Content-Type: " & type & vbCrLf & "Content-Length: " & answer.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf
+            Dim reply As String = "HTTP/1.1 " & status & If(status = 200, " OK", " Error") & vbCrLf & "Content-Type: " & type & vbCrLf & "Content-Length: " & answer.Length & vbCrLf & "Connection: close" & vbCrLf & "Proxy-Connection: close" & vbCrLf & vbCrLf
             Dim replyHead() As Byte = Encoding.ASCII.GetBytes(reply)
             stream.Write(replyHead, 0, replyHead.Length)
             stream.Write(answer, 0, answer.Length)
