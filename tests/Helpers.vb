@@ -120,10 +120,12 @@ Public MustInherit Class ProgramTest
         Return Until(Function() File.ReadAllText(DeviceLog).Contains(text), seconds)
     End Function
 
-    ''' <summary>Closes what a test left open.</summary>
+    ''' <summary>Closes what a test left open, the forms opened last first, as a user would.</summary>
     <TearDown>
     Public Sub CloseForms()
-        For Each f As Form In New ArrayList(Application.OpenForms)
+        Dim forms As New ArrayList(Application.OpenForms)
+        forms.Reverse()
+        For Each f As Form In forms
             Try
                 f.BeginInvoke(New Action(AddressOf f.Close))
             Catch ex As Exception

@@ -210,6 +210,7 @@ Public Class MainFormTests
         Click(s.btnSave)
         Answer(DialogResult.Yes)
         Assert.IsTrue(MainFormStarted())
+        Assert.IsTrue(Until(Function() s.IsDisposed), "the old program did not end")
     End Sub
 
     <Test>

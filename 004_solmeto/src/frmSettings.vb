@@ -31,8 +31,9 @@ Public Class frmSettings
     Private Sub frmSettings_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         ' When the form was not opened from the map, its owner must be a frmType1, and that form's
-        ' timer is restarted here.
-        If commingFromMap = False Then
+        ' timer is restarted here. After Yes to the restart, Application.Exit may already have
+        ' closed the owner, and then there is nothing to restart.
+        If commingFromMap = False AndAlso Me.Owner IsNot Nothing Then
 
             Dim newcall As frmType1 = CType(Me.Owner, frmType1)
             newcall.Timer1.Enabled = True
