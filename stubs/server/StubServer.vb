@@ -59,7 +59,7 @@ Module StubServer
             Catch ex As Exception
                 status = 500
                 type = "text/xml; charset=utf-8"
-                answer = Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body><soap:Fault><faultcode>soap:Server</faultcode><faultstring>" & SecurityElement(ex.Message) & "</faultstring></soap:Fault></soap:Body></soap:Envelope>")
+                answer = Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body><soap:Fault><faultcode>soap:Server</faultcode><faultstring>" & System.Security.SecurityElement.Escape(ex.Message) & "</faultstring></soap:Fault></soap:Body></soap:Envelope>")
             End Try
             Console.WriteLine(parts(0) & " " & url.ToString() & " " & status)
             Dim reply As String = "HTTP/1.1 " & status & If(status = 200, " OK", " Error") & vbCrLf & "Content-Type: " & type & vbCrLf & "Content-Length: " & answer.Length & vbCrLf & "Connection: close" & vbCrLf & "Proxy-Connection: close" & vbCrLf & vbCrLf
@@ -87,10 +87,6 @@ Module StubServer
         Return sb.ToString(0, sb.Length - 4)
     End Function
 
-    Private Function SecurityElement(ByVal text As String) As String
-        Return System.Security.SecurityElement.Escape(text)
-    End Function
-
     ''' <summary>Answers one request; Nothing means not found.</summary>
     Private Function Route(ByVal method As String, ByVal url As Uri, ByVal body As String, ByRef type As String) As Byte()
         If method = "POST" AndAlso url.AbsolutePath.EndsWith(".asmx") Then
@@ -107,7 +103,7 @@ Module StubServer
             End Using
         End If
         If url.Host = "maps.google.com" AndAlso url.AbsolutePath = "/maps/geo" Then
-            Dim found() As DataRow = Db.Tables("geo").Select("name = '" & Query(url, "q").Replace("'", "''") & "'")
+            Dim found() As DataRow = Db.Tables("geo").Select("name = '" & Text(Query(url, "q")) & "'")
             If found.Length = 0 Then Return Encoding.ASCII.GetBytes("602,0,0,0")
             Return Encoding.ASCII.GetBytes("200," & found(0)("accuracy").ToString() & "," & found(0)("lat").ToString() & "," & found(0)("lon").ToString())
         End If
