@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Threading
 Imports NUnit.Framework
@@ -118,6 +120,68 @@ Public MustInherit Class ProgramTest
 
     Public Shared Function Logged(ByVal text As String, Optional ByVal seconds As Integer = 20) As Boolean
         Return Until(Function() File.ReadAllText(DeviceLog).Contains(text), seconds)
+    End Function
+
+    ''' <summary>Runs steps with the programs' requests going through a proxy of its own, which
+    ''' hands each one to the stand-in server and passes its answer on as change makes it (given
+    ''' the address and the answer); with no change, the network is down.</summary>
+    Public Shared Sub Through(ByVal change As Func(Of String, Byte(), Byte()), ByVal steps As Action)
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim server As New Uri(Environment.GetEnvironmentVariable("http_proxy"))
+        Dim old As IWebProxy = WebRequest.DefaultWebProxy
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & If(change Is Nothing, 1, CType(listener.LocalEndpoint, IPEndPoint).Port))
+        Start(Sub()
+                  Try
+                      Do
+                          Using client As TcpClient = listener.AcceptTcpClient(), upstream As New TcpClient(server.Host, server.Port)
+                              Dim s As NetworkStream = client.GetStream()
+                              Dim head As String = ""
+                              While Not head.EndsWith(vbCrLf & vbCrLf)
+                                  head &= ChrW(s.ReadByte())
+                              End While
+                              If head.Contains("Expect: 100-continue") Then s.Write(Text.Encoding.ASCII.GetBytes("HTTP/1.1 100 Continue" & vbCrLf & vbCrLf), 0, 25)
+                              Dim length As Integer = 0
+                              For Each line As String In head.Split(New String() {vbCrLf}, StringSplitOptions.None)
+                                  If line.StartsWith("Content-Length:") Then length = CInt(line.Substring(15))
+                              Next
+                              Dim request(length - 1) As Byte
+                              For got As Integer = 0 To length - 1
+                                  request(got) = CByte(s.ReadByte())
+                              Next
+                              Dim u As NetworkStream = upstream.GetStream()
+                              Dim headBytes() As Byte = Text.Encoding.ASCII.GetBytes(head.Replace("Expect: 100-continue" & vbCrLf, ""))
+                              u.Write(headBytes, 0, headBytes.Length)
+                              u.Write(request, 0, length)
+                              Dim answer As New MemoryStream
+                              u.CopyTo(answer)
+                              Dim changed() As Byte = change(head.Split(" "c)(1), answer.ToArray())
+                              s.Write(changed, 0, changed.Length)
+                          End Using
+                      Loop
+                  Catch ex As Exception
+                  End Try
+              End Sub)
+        Try
+            steps()
+        Finally
+            WebRequest.DefaultWebProxy = old
+            listener.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>An answer without its length, as a server that does not know it sends it.</summary>
+    Public Shared Function NoLength(ByVal address As String, ByVal answer() As Byte) As Byte()
+        Dim latin As Text.Encoding = Text.Encoding.GetEncoding(28591)
+        Return latin.GetBytes(New Text.RegularExpressions.Regex("Content-Length: \d+\r\n").Replace(latin.GetString(answer), "", 1))
+    End Function
+
+    ''' <summary>The named file's answer cut before its last 8 bytes, where the connection drops.</summary>
+    Public Shared Function Dropped(ByVal name As String) As Func(Of String, Byte(), Byte())
+        Return Function(address, answer)
+                   If address.EndsWith(name) Then Array.Resize(answer, answer.Length - 8)
+                   Return answer
+               End Function
     End Function
 
     ''' <summary>Closes what a test left open, the forms opened last first, as a user would.</summary>

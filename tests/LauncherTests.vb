@@ -50,6 +50,15 @@ Public Class LauncherTests
         Assert.AreEqual("Help, version 3.", File.ReadAllText(Folder & "help_en.txt").Trim())
         Assert.IsTrue(File.Exists(Folder & "pomoc_hr.txt"))
         Assert.IsTrue(t.Join(10000))
+
+        Settings("version", "2", "firstTime", "false", "lightOn", "true")
+        File.Delete(Folder & "help_en.txt")
+        Through(AddressOf NoLength, Sub()
+                                        Start(Sub() Global.update.update.Main(New String() {}))
+                                        Assert.IsTrue(MainFormStarted(), "the update without lengths failed")
+                                    End Sub)
+        Assert.AreEqual("3", Setting("version"))
+        Assert.AreEqual("Help, version 3.", File.ReadAllText(Folder & "help_en.txt").Trim())
     End Sub
 
     <Test>
@@ -65,5 +74,14 @@ Public Class LauncherTests
         Finally
             File.Move(served & ".away", served)
         End Try
+
+        File.WriteAllText(Folder & "help_en.txt", "Help, version 2.")
+        Through(Dropped("help_en.txt"), Sub()
+                                            Start(Sub() Global.update.update.Main(New String() {}))
+                                            StringAssert.StartsWith("Preuzimanje nije uspjelo: ", Answer(DialogResult.OK))
+                                            Assert.IsTrue(Started("solmeto.exe"))
+                                        End Sub)
+        Assert.AreEqual("Help, version 2.", File.ReadAllText(Folder & "help_en.txt"))
+        Assert.AreEqual("2", Setting("version"))
     End Sub
 End Class

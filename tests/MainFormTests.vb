@@ -37,6 +37,12 @@ Public Class MainFormTests
         Return String.Join(";", texts.ToArray())
     End Function
 
+    ''' <summary>Whether this process still holds the file open.</summary>
+    Private Shared Function Held(ByVal file As String) As Boolean
+        Dim ls As Process = Process.Start(New ProcessStartInfo("ls", "-l /proc/" & Process.GetCurrentProcess().Id & "/fd") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Return ls.StandardOutput.ReadToEnd().Contains("-> " & file)
+    End Function
+
     <Test>
     Public Sub Tracking_shows_the_searching_state_then_each_place_the_user_is_in()
         Dim f = Solmeto(New String() {"- - 2", "- - 2", "- - 3", PlaceOne, PlaceOne, PlaceTwo}, "firstTime", "true")
@@ -110,6 +116,11 @@ Public Class MainFormTests
         Click(f.pb_Image)
         Dim g = Find(Of Global.solmeto.frmGallery_Image)()
         Assert.AreEqual("False True", Ui(g, Function() g.pb_Left.Enabled & " " & g.pb_Right.Enabled))
+        Through(Nothing, Sub()
+                             Click(g.pb_Right)
+                             Answer(DialogResult.OK)
+                         End Sub)
+        Assert.AreEqual("False True 0", Ui(g, Function() g.pb_Left.Enabled & " " & g.pb_Right.Enabled & " " & g.Actual_Image_index))
         Click(g.pb_Right)
         Assert.IsTrue(Until(Function() Ui(g, Function() g.pb_Left.Enabled AndAlso Not g.pb_Right.Enabled AndAlso g.Actual_Image_index = 1)))
         Click(g.PictureBox1)
@@ -130,6 +141,16 @@ Public Class MainFormTests
         Click(g.pb_Play)
         Assert.IsTrue(Logged("wmplayer: /trg.mpg, 15 bytes"))
         Assert.IsTrue(File.Exists("/trg.mpg"))
+        File.WriteAllText(DeviceLog, "")
+        Through(AddressOf NoLength, Sub()
+                                        Click(g.pb_Play)
+                                        Assert.IsTrue(Logged("wmplayer: /trg.mpg, 15 bytes"), "not played without a length")
+                                    End Sub)
+        Through(Dropped("trg.mpg"), Sub()
+                                        Click(g.pb_Play)
+                                        Answer(DialogResult.OK)
+                                    End Sub)
+        Assert.IsFalse(Held("/trg.mpg"))
         g.Invoke(New Action(AddressOf g.Close))
         Assert.IsFalse(File.Exists("/trg.mpg"))
     End Sub
@@ -145,6 +166,7 @@ Public Class MainFormTests
         Assert.IsTrue(Logged("sound: play \zvono.mp3"))
         Click(g.pb_Stop)
         Assert.IsTrue(Logged("sound: stop"))
+        Assert.IsTrue(Logged("sound: close \zvono.mp3"))
         g.Invoke(New Action(AddressOf g.Close))
         Assert.IsFalse(File.Exists("/zvono.mp3"))
         Assert.IsTrue(Ui(f, Function() f.Timer1.Enabled))
@@ -174,6 +196,10 @@ Public Class MainFormTests
         map.Invoke(New Action(Sub() map.TextBox1.Text = "Atlantida"))
         Click(map.pbGo)
         StringAssert.Contains("can't find location", Answer(DialogResult.OK))
+        Through(Nothing, Sub()
+                             Click(map.pbGo)
+                             StringAssert.Contains("can't find location", Answer(DialogResult.OK))
+                         End Sub)
 
         map.Invoke(New Action(AddressOf map.Close))
         Assert.AreEqual("False True True False", Ui(f, Function() String.Join(" ", f.MinimizeBox, f.Timer1.Enabled, f.pb_Search.Visible, f.lblTitle.Visible)))

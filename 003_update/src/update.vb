@@ -69,10 +69,10 @@ Partial Public Class update
             Dim Url As [String] = "http://downloads.example/mobile/updateing.jpg"
 
             Dim objRequest As HttpWebRequest = CType(HttpWebRequest.Create(Url), HttpWebRequest)
-            Dim objResponse As HttpWebResponse = CType(objRequest.GetResponse(), HttpWebResponse)
-
-            Dim oImage As Image = New Bitmap(objResponse.GetResponseStream)
-            objResponse.Close()
+            Dim oImage As Image
+            Using objResponse As HttpWebResponse = CType(objRequest.GetResponse(), HttpWebResponse)
+                oImage = New Bitmap(objResponse.GetResponseStream)
+            End Using
 
             PictureBox_back_image.Image = oImage
 
@@ -82,10 +82,10 @@ Partial Public Class update
             Me.Refresh()
 
 
-            Timer1.Enabled = True
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+        Timer1.Enabled = True
 
     End Sub
 
@@ -154,7 +154,8 @@ Partial Public Class update
                     'finally write the stream
                     Dim length As Long = response.ContentLength
 
-                    writestream = New FileStream(LocalPath, FileMode.Create)
+                    ' written beside the program file, which is replaced only once the whole file has come
+                    writestream = New FileStream(LocalPath & ".new", FileMode.Create)
 
                     Dim bytesize As Integer
                     Dim readarray(4096) As Byte
@@ -164,10 +165,16 @@ Partial Public Class update
                         writestream.Write(readarray, 0, bytesize)
                         bytesize = outputstream.Read(readarray, 0, 4096)
 
-                        If pb1.Maximum > pb1.Value Then
+                        If length > 0 AndAlso pb1.Maximum > pb1.Value Then
                             pb1.Value = CType(writestream.Length() / length * pb1.Maximum, Integer)
                         End If
                     End While
+                    If length >= 0 AndAlso writestream.Length <> length Then
+                        Throw New IOException("The connection closed after " & writestream.Length & " of " & length & " bytes.")
+                    End If
+                    writestream.Close()
+                    File.Delete(LocalPath)
+                    File.Move(LocalPath & ".new", LocalPath)
                 Catch ex As Exception
                     rows = ds_lang.Tables("lgui").Select("phraze='lbl_downFail'")
                     downOK = False
@@ -175,7 +182,10 @@ Partial Public Class update
                 Finally
                     If response IsNot Nothing Then response.Close()
                     If outputstream IsNot Nothing Then outputstream.Close()
-                    If writestream IsNot Nothing Then writestream.Close()
+                    If writestream IsNot Nothing Then
+                        writestream.Close()
+                        File.Delete(LocalPath & ".new")
+                    End If
                 End Try
             End If
         Next

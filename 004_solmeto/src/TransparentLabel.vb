@@ -35,7 +35,7 @@ Public Class TransparentLabel
             Dim sb As New SolidBrush(Me.ForeColor)
             ' The text is drawn at (1, 1) in the label's own coordinates.
             gr.DrawString(Me.Text, Me.Font, sb, 1, 1)
-            gr.Dispose()
+            sb.Dispose()
         End If
     End Sub
 #End Region

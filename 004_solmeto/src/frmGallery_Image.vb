@@ -23,6 +23,24 @@ Public Class frmGallery_Image
         Beep()
         Cursor.Current = Cursors.WaitCursor
         Cursor.Show()
+
+        Dim strActual_Image As String = Me.Image_list(actual_Image_index - 1).ToString
+        Dim newImage As Image
+
+        ' The image is downloaded again on every step. A failed request is shown and leaves the
+        ' image, its index and the buttons as they were.
+        Try
+            Dim request3 As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(strActual_Image), Net.HttpWebRequest)
+            Dim response3 As Net.HttpWebResponse = CType(request3.GetResponse, Net.HttpWebResponse)
+            newImage = New Bitmap(response3.GetResponseStream)
+            response3.Close()
+        Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            Cursor.Hide()
+            MessageBox.Show(ex.Message)
+            Exit Sub
+        End Try
+
         ' The button states keep the index within 0 to Count-1: left is off at the first image and
         ' right at the last.
         Me.Actual_Image_index = Me.Actual_Image_index - 1
@@ -38,16 +56,7 @@ Public Class frmGallery_Image
             Me.pb_Right.Enabled = False
         End If
 
-        Dim strActual_Image As String = Me.Image_list(actual_Image_index).ToString
-        Dim newImage As Image
-
-        ' The image is downloaded again on every step, and a failed request throws from this
-        ' handler after the index has moved.
-        Dim request3 As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(strActual_Image), Net.HttpWebRequest)
-        Dim response3 As Net.HttpWebResponse = CType(request3.GetResponse, Net.HttpWebResponse)
-        newImage = New Bitmap(response3.GetResponseStream)
-        response3.Close()
-
+        Me.PictureBox1.Image.Dispose()
         Me.PictureBox1.Image = newImage
 
         Cursor.Current = Cursors.Default
@@ -58,6 +67,22 @@ Public Class frmGallery_Image
         Beep()
         Cursor.Current = Cursors.WaitCursor
         Cursor.Show()
+
+        Dim strActual_Image As String = Me.Image_list(actual_Image_index + 1).ToString
+        Dim newImage As Image
+
+        Try
+            Dim request3 As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(strActual_Image), Net.HttpWebRequest)
+            Dim response3 As Net.HttpWebResponse = CType(request3.GetResponse, Net.HttpWebResponse)
+            newImage = New Bitmap(response3.GetResponseStream)
+            response3.Close()
+        Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            Cursor.Hide()
+            MessageBox.Show(ex.Message)
+            Exit Sub
+        End Try
+
         Me.Actual_Image_index = Me.Actual_Image_index + 1
         ' With 3 images, stepping from index 1 to 2 reaches Count-1 and disables right.
         If Me.Actual_Image_index = Me.Image_list.Count - 1 Then
@@ -72,14 +97,7 @@ Public Class frmGallery_Image
             Me.pb_Left.Enabled = False
         End If
 
-        Dim strActual_Image As String = Me.Image_list(actual_Image_index).ToString
-        Dim newImage As Image
-
-        Dim request3 As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(strActual_Image), Net.HttpWebRequest)
-        Dim response3 As Net.HttpWebResponse = CType(request3.GetResponse, Net.HttpWebResponse)
-        newImage = New Bitmap(response3.GetResponseStream)
-        response3.Close()
-
+        Me.PictureBox1.Image.Dispose()
         Me.PictureBox1.Image = newImage
         Cursor.Current = Cursors.Default
         Cursor.Hide()

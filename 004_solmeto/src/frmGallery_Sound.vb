@@ -90,12 +90,11 @@ Public Class frmGallery_Sound
 
     Private Sub Stop_sound()
 
-        ' initialization
-        hSound = CType(System.IntPtr.Zero, IntPtr)
-
         ' stop play sound 
         SndClose(hSound)
         SndStop(SND_SCOPE_PROCESS, hSound)
+
+        hSound = CType(System.IntPtr.Zero, IntPtr)
     End Sub
 
     Private Sub ListView1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
@@ -172,7 +171,7 @@ Public Class frmGallery_Sound
 
     ''' <summary>
     ''' Saves to the root folder under the file name only, so sources with the same name share one
-    ''' local file, which FileMode.Create overwrites. Returns False on any exception.
+    ''' local file, which FileMode.Create overwrites. Shows any exception and returns False.
     ''' </summary>
     Private Function DownloadFile(ByVal source_File_url As String, ByVal save_to As String) As Boolean
         Dim req As System.Net.HttpWebRequest = Nothing
@@ -195,7 +194,8 @@ Public Class frmGallery_Sound
             Dim read As Integer
 
 
-            Me.pProgress.Maximum = Convert.ToInt32(res.ContentLength)
+            ' A server that does not know the length sends -1; the bar then keeps its maximum.
+            If res.ContentLength >= 0 Then Me.pProgress.Maximum = Convert.ToInt32(res.ContentLength)
             Do
 
                 ' Read returns 0 at the end of the stream; that last pass writes nothing and ends
@@ -215,13 +215,20 @@ Public Class frmGallery_Sound
 
 
             Loop While read <> 0
+            If res.ContentLength >= 0 AndAlso Progress <> res.ContentLength Then
+                Throw New IO.IOException("The connection closed after " & Progress & " of " & res.ContentLength & " bytes.")
+            End If
             fs.Close()
             res.Close()
             req.Abort()
 
             Return True
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
             Return False
+        Finally
+            If fs IsNot Nothing Then fs.Close()
+            If res IsNot Nothing Then res.Close()
         End Try
     End Function
 

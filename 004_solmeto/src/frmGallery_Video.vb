@@ -63,7 +63,7 @@ Public Class frmGallery_Video
     End Sub
 
     ''' <summary>
-    ''' Overwrites any existing root file of the same name and returns False on any exception.
+    ''' Overwrites any existing root file of the same name; shows any exception and returns False.
     ''' </summary>
     Private Function DownloadFile(ByVal source_File_url As String, ByVal save_to As String) As Boolean
         Dim req As System.Net.HttpWebRequest = Nothing
@@ -86,7 +86,8 @@ Public Class frmGallery_Video
             Dim read As Integer
 
 
-            Me.pProgress.Maximum = Convert.ToInt32(res.ContentLength)
+            ' A server that does not know the length sends -1; the bar then keeps its maximum.
+            If res.ContentLength >= 0 Then Me.pProgress.Maximum = Convert.ToInt32(res.ContentLength)
             Do
 
                 read = sr.Read(buffer, 0, buffer.Length)
@@ -103,13 +104,20 @@ Public Class frmGallery_Video
 
                
             Loop While read <> 0
+            If res.ContentLength >= 0 AndAlso Progress <> res.ContentLength Then
+                Throw New IO.IOException("The connection closed after " & Progress & " of " & res.ContentLength & " bytes.")
+            End If
             fs.Close()
             res.Close()
             req.Abort()
 
             Return True
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
             Return False
+        Finally
+            If fs IsNot Nothing Then fs.Close()
+            If res IsNot Nothing Then res.Close()
         End Try
     End Function
 

@@ -288,6 +288,8 @@ Public Class frmMap
     Public Sub cmb_Lista_lokacija_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmb_Lista_lokacija.SelectedIndexChanged
         Dim item As cmb_Item
 
+        ' Clearing the list in Popuni_mapu leaves no entry selected.
+        If Me.cmb_Lista_lokacija.SelectedIndex < 0 Then Exit Sub
         Beep()
         Cursor.Current = Cursors.WaitCursor
         Cursor.Show()
@@ -302,13 +304,14 @@ Public Class frmMap
     End Sub
 
     Sub GeoCoding_map()
-        On Error Resume Next
+        ' A failed request or an unexpected reply is taken as a place not found.
+        On Error GoTo notFound
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         System.Windows.Forms.Cursor.Show()
         Dim uriaddress As System.Uri
         Dim cord As String
 
-        uriaddress = New System.Uri("http://maps.google.com/maps/geo?q=" & Me.TextBox1.Text & "&key=" & Me.API_key & "&output=csv")
+        uriaddress = New System.Uri("http://maps.google.com/maps/geo?q=" & Uri.EscapeDataString(Me.TextBox1.Text) & "&key=" & Me.API_key & "&output=csv")
 
         Dim wc_response As System.Net.HttpWebResponse = System.Net.HttpWebRequest.Create(uriaddress).GetResponse
         Dim sr As System.IO.StreamReader = New System.IO.StreamReader(wc_response.GetResponseStream())
@@ -336,6 +339,7 @@ Public Class frmMap
             Call popuni_mapu(zoom, fu.decimalSepTocka(Me.cordinata_X), fu.decimalSepTocka(Me.cordinata_Y))
             Exit Sub
         Else
+notFound:
             MessageBox.Show("Sorry, but application can't find location !")
             Cursor.Current = Cursors.Default
             Cursor.Hide()

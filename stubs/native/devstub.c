@@ -1,5 +1,6 @@
 /* Stand-in for the handheld's native libraries, which Mono cannot load here:
- *  - aygshell.dll: SndOpen, SndPlayAsync, SndClose, SndStop report what they play and that they stop;
+ *  - aygshell.dll: SndOpen, SndPlayAsync, SndClose, SndStop report what they play and close and
+ *    that they stop;
  *  - coredll.dll: SystemIdleTimerReset reports one line;
  *  - gpsapi.dll (GPS Intermediate Driver): GPSGetPosition reads the next line of the track file
  *    named by GPS_TRACK ("<latitude> <longitude> <satellites>", or "- - <satellites>" for no fix;
@@ -36,7 +37,10 @@ int32_t SndPlayAsync(void *handle, uint32_t flags) {
     report("sound: play %s", sound_file);
     return 0;
 }
-int32_t SndClose(void *handle) { return 0; }
+int32_t SndClose(void *handle) {
+    if (handle) report("sound: close %s", (const char *)handle);
+    return 0;
+}
 int32_t SndStop(int32_t scope, void *handle) {
     report("sound: stop");
     return 0;
