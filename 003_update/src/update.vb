@@ -13,7 +13,7 @@ Partial Public Class update
     Public updatePath As String = "http://downloads.example/mobile/update/"
 
     Public lang As String
-    Public tmpVerzija As String
+    Public installedVersion As String
     Public idPoziv As Integer = 0
 
     Dim lblText As String
@@ -60,13 +60,13 @@ Partial Public Class update
         If args <> "" Then idPoziv = args
         lang = lan
         lblText = lblTex
-        tmpVerzija = verzija
+        installedVersion = verzija
         'Add any initialization after the InitializeComponent() call
     End Sub
 
     Private Sub form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Dim Url As [String] = "http://downloads.example/mobile/updateing.jpg"
+            Dim Url As String = "http://downloads.example/mobile/updateing.jpg"
 
             Dim objRequest As HttpWebRequest = CType(HttpWebRequest.Create(Url), HttpWebRequest)
             Dim oImage As Image
@@ -100,8 +100,8 @@ Partial Public Class update
         lbl_update.Text = rows(0).Item("lang_" & lang)
         Me.Refresh()
         If idPoziv <> 0 Then
-            Dim tmp As Process = System.Diagnostics.Process.GetProcessById(idPoziv)
-            tmp.Kill()
+            Dim callingProcess As Process = System.Diagnostics.Process.GetProcessById(idPoziv)
+            callingProcess.Kill()
         End If
 
 
@@ -109,10 +109,10 @@ Partial Public Class update
         rows = ds_lang.Tables("lgui").Select("phraze='lbl_downloadingFile'")
         Dim dwload_lan As String = rows(0).Item("lang_" & lang)
         Dim lista As String
-        Dim win_win As New settings.settings
+        Dim listService As New settings.settings
 
-        lista = win_win.getUpdate(tmpVerzija)
-        win_win.Dispose()
+        lista = listService.getUpdate(installedVersion)
+        listService.Dispose()
 
 
         Dim arrayLista As ArrayList = New ArrayList(lista.Split(";"c))
@@ -147,7 +147,7 @@ Partial Public Class update
                     request = CType(WebRequest.Create(updateURL), HttpWebRequest)
                     request.Method = "GET"
 
-                    response = CType(CType(request.GetResponse(), WebResponse), HttpWebResponse)
+                    response = CType(request.GetResponse(), HttpWebResponse)
 
                     outputstream = response.GetResponseStream()
 
@@ -200,9 +200,9 @@ Partial Public Class update
             lbl_update.Text = rows(0).Item("lang_" & lang)
             Me.Refresh()
 
-            Dim win_win1 As New settings.settings
-            Dim version_i As String = win_win1.getVersion()
-            win_win1.Dispose()
+            Dim versionService As New settings.settings
+            Dim version_i As String = versionService.getVersion()
+            versionService.Dispose()
 
             Dim ds_settings As New DataSet()
             ds_settings.ReadXml(xmlFileUrlSet)
