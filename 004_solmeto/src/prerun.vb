@@ -11,8 +11,8 @@ Public Class prerun
     Public Shared Sub Main()
         Dim instalationPath As String = New Uri(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath
         ' FileInfo needs CodeBase to be a plain file path.
-        Dim fix As New FileInfo(instalationPath)
-        Dim rootPath As String = fix.DirectoryName & "\" ' locirani path
+        Dim appFile As New FileInfo(instalationPath)
+        Dim rootPath As String = appFile.DirectoryName & "\" ' locirani path
         Dim setPath As String = rootPath & "mobyset.dll" ' locirani path od settings fajla
         Dim setDB As New DataSet ' kreiramo set-ove
         ' The settings file is XML despite its extension. ReadXml throws if the file is missing or
