@@ -19,14 +19,13 @@ Public Class fu
             fract = Replace(fract, ".", "")
             ' More than nine digits after the degrees overflow Integer, and CInt throws.
             Dim intFract As Integer = CInt(fract)
-            Dim strFract As String = intFract.ToString
 
             Dim newFract As String = (intFract / (6 * 10 ^ (Len(fract) - 1))).ToString
 
             ' Cutting two characters removes the leading "0" and a one-character separator.
             ' Minutes must therefore stay below 60.
             newFract = whole & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Right(newFract, Len(newFract) - 2)
-            strNew = newFract.ToString
+            strNew = newFract
         End If
         Return strNew
     End Function
@@ -43,12 +42,11 @@ Public Class fu
             Dim fract As String = Right(strNew, Len(strNew) - 2)
             fract = Replace(fract, ".", "")
             Dim intFract As Integer = CInt(fract)
-            Dim strFract As String = intFract.ToString
 
             Dim newFract As String = (intFract / (6 * 10 ^ (Len(fract) - 1))).ToString
 
             newFract = whole & "." & Right(newFract, Len(newFract) - 2)
-            strNew = newFract.ToString
+            strNew = newFract
         End If
         Return strNew
     End Function
@@ -70,10 +68,8 @@ Public Class fu
     End Function
 
     Public Shared Function HexStringToBase10Int(ByVal hex As String) As Integer
-        Dim ret As Integer = 0
         ' Throws FormatException on any character that is not a hex digit.
-        ret = Convert.ToInt32(hex, 16)
-        Return ret
+        Return Convert.ToInt32(hex, 16)
     End Function
 
 End Class
