@@ -85,20 +85,20 @@ Public Class frmMap
         ' Each phrase row must exist in lgui.dll, read here as XML, or foundRows(0) throws. The
         ' column is "lang_" plus the language code.
         Dim foundRows() As DataRow
-        Dim dt As New DataSet
-        dt.ReadXml(xmlFileUrl)
-        foundRows = dt.Tables("lgui").Select("phraze='street'")
+        Dim dsLang As New DataSet
+        dsLang.ReadXml(xmlFileUrl)
+        foundRows = dsLang.Tables("lgui").Select("phraze='street'")
         street = CType(foundRows(0)("lang_" & lang), String)
-        foundRows = dt.Tables("lgui").Select("phraze='city'")
+        foundRows = dsLang.Tables("lgui").Select("phraze='city'")
         city = CType(foundRows(0)("lang_" & lang), String)
-        foundRows = dt.Tables("lgui").Select("phraze='region'")
+        foundRows = dsLang.Tables("lgui").Select("phraze='region'")
         region = CType(foundRows(0)("lang_" & lang), String)
-        foundRows = dt.Tables("lgui").Select("phraze='zoom_level'")
+        foundRows = dsLang.Tables("lgui").Select("phraze='zoom_level'")
         zoomLevel = CType(foundRows(0)("lang_" & lang), String)
-        foundRows = dt.Tables("lgui").Select("phraze='enterLoc'")
+        foundRows = dsLang.Tables("lgui").Select("phraze='enterLoc'")
         enterLoc = CType(foundRows(0)("lang_" & lang), String)
         foundRows = Nothing
-        dt.Dispose()
+        dsLang.Dispose()
 
     End Sub
 
@@ -137,27 +137,27 @@ Public Class frmMap
     Sub popuniView(ByVal razina As Integer)
         cbZoom.Items.Clear()
 
-        Dim itemzlikaR12 As New cmb_Item
-        itemzlikaR12.text = Me.zoomLevel
-        itemzlikaR12.id = 0
-        cbZoom.Items.Add(itemzlikaR12)
+        Dim headerItem As New cmb_Item
+        headerItem.text = Me.zoomLevel
+        headerItem.id = 0
+        cbZoom.Items.Add(headerItem)
         If razina <> 17 Then
-            Dim itemzlikaR As New cmb_Item
-            itemzlikaR.id = 17
-            itemzlikaR.text = Me.street
-            cbZoom.Items.Add(itemzlikaR)
+            Dim streetItem As New cmb_Item
+            streetItem.id = 17
+            streetItem.text = Me.street
+            cbZoom.Items.Add(streetItem)
         End If
         If razina <> 14 Then
-            Dim itemzlikaR2 As New cmb_Item
-            itemzlikaR2.id = 14
-            itemzlikaR2.text = Me.city
-            cbZoom.Items.Add(itemzlikaR2)
+            Dim cityItem As New cmb_Item
+            cityItem.id = 14
+            cityItem.text = Me.city
+            cbZoom.Items.Add(cityItem)
         End If
         If razina <> 11 Then
-            Dim itemzlikaR3 As New cmb_Item
-            itemzlikaR3.id = 11
-            itemzlikaR3.text = Me.region
-            cbZoom.Items.Add(itemzlikaR3)
+            Dim regionItem As New cmb_Item
+            regionItem.id = 11
+            regionItem.text = Me.region
+            cbZoom.Items.Add(regionItem)
         End If
         cbZoom.SelectedIndex = 0
     End Sub
@@ -171,7 +171,7 @@ Public Class frmMap
             If centar_X <> "0" And centar_Y <> "0" Then
 
 
-                Dim mapaa As appType1.Gps_info
+                Dim gps_info As appType1.Gps_info
 
                 Dim myImage As System.Drawing.Image
                 Dim uriaddress As System.Uri
@@ -189,9 +189,9 @@ Public Class frmMap
                 Me.cord_y_big_range_max = Convert.ToDouble(fu.decimalSep(centar_Y)) + Convert.ToDouble(fu.decimalSep(faktor_pomaka_y))
 
 
-                mapaa = New appType1.Gps_info
-                dt = mapaa.Data(fu.decimalSepTocka(centar_X), fu.decimalSepTocka(centar_Y), Me.Odabrani_jezik, fu.decimalSepTocka(Me.faktor_pomaka_x), fu.decimalSepTocka(Me.faktor_pomaka_y)).Tables(0)
-                mapaa.Dispose()
+                gps_info = New appType1.Gps_info
+                dt = gps_info.Data(fu.decimalSepTocka(centar_X), fu.decimalSepTocka(centar_Y), Me.Odabrani_jezik, fu.decimalSepTocka(Me.faktor_pomaka_x), fu.decimalSepTocka(Me.faktor_pomaka_y)).Tables(0)
+                gps_info.Dispose()
 
                 points_list = ""
                 ' The count starts at 1 for the user's own marker. It is raised before the check,
@@ -212,8 +212,8 @@ Public Class frmMap
                 ' because a comma separates the two coordinates in the URL.
                 points_list = Replace(current_x, ",", ".") & "," & Replace(current_y, ",", ".") 'korisnik
 
-                Dim dataRower As DataRow
-                For Each dataRower In dt.Rows
+                Dim locationRow As DataRow
+                For Each locationRow In dt.Rows
                     ukupno_tocaka += 1
                     ' With 36 rows and nine labels per colour, marker_boja_no never goes past 3,
                     ' the last filled colour.
@@ -221,8 +221,8 @@ Public Class frmMap
 
                     ' The marker sits midway between columns 1 and 2, e.g. 45.0 and 45.2 give
                     ' 45.1. Columns 3 and 4 give y the same way.
-                    x = Convert.ToDouble(fu.decimalSep(dataRower.Item(1))) + ((Convert.ToDouble(fu.decimalSep(dataRower.Item(2)))) - Convert.ToDouble(fu.decimalSep(dataRower.Item(1)))) / 2
-                    y = Convert.ToDouble(fu.decimalSep(dataRower.Item(3))) + ((Convert.ToDouble(fu.decimalSep(dataRower.Item(4)))) - Convert.ToDouble(fu.decimalSep(dataRower.Item(3)))) / 2
+                    x = Convert.ToDouble(fu.decimalSep(locationRow.Item(1))) + ((Convert.ToDouble(fu.decimalSep(locationRow.Item(2)))) - Convert.ToDouble(fu.decimalSep(locationRow.Item(1)))) / 2
+                    y = Convert.ToDouble(fu.decimalSep(locationRow.Item(3))) + ((Convert.ToDouble(fu.decimalSep(locationRow.Item(4)))) - Convert.ToDouble(fu.decimalSep(locationRow.Item(3)))) / 2
                     If point_no > 57 Then
                         point_no = 49
                         marker_boja_no += 1
@@ -237,8 +237,8 @@ Public Class frmMap
 
 
                     Dim item As New cmb_Item
-                    item.text = marker_oznaka & " - " & marker_boja(marker_boja_no) & " | " & dataRower.Item(5).ToString
-                    item.id = dataRower.Item(0)
+                    item.text = marker_oznaka & " - " & marker_boja(marker_boja_no) & " | " & locationRow.Item(5).ToString
+                    item.id = locationRow.Item(0)
                     Me.cmb_Lista_lokacija.Items.Add(item)
 
                 Next
@@ -270,7 +270,7 @@ Public Class frmMap
     End Sub
 
     Private Sub cbZoom_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbZoom.SelectedIndexChanged
-        Dim itema As cmb_Item
+        Dim zoomItem As cmb_Item
 
         ' Index 0 is the header. Skipping it also stops the SelectedIndex = 0 set in popuniView
         ' from reloading the map.
@@ -279,10 +279,10 @@ Public Class frmMap
         Cursor.Current = Cursors.WaitCursor
         Cursor.Show()
 
-        itema = Me.cbZoom.Items.Item(Me.cbZoom.SelectedIndex)
+        zoomItem = Me.cbZoom.Items.Item(Me.cbZoom.SelectedIndex)
         ' The centre is cordinata_X/Y, which geocoding can move. current_x/y stays on the user for
         ' the user's marker.
-        Call popuni_mapu(itema.id, fu.decimalSepTocka(Me.cordinata_X), fu.decimalSepTocka(Me.cordinata_Y))
+        Call popuni_mapu(zoomItem.id, fu.decimalSepTocka(Me.cordinata_X), fu.decimalSepTocka(Me.cordinata_Y))
     End Sub
 
     Public Sub cmb_Lista_lokacija_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmb_Lista_lokacija.SelectedIndexChanged
@@ -323,18 +323,17 @@ Public Class frmMap
         ' The reply is status, accuracy, latitude, longitude. Only status 200 means a place was
         ' found.
         If cord.Substring(0, 3) = "200" Then
-            Dim niz0() As String
-            Dim s2 As String
-            Dim niz As Array
-            Dim niz2 As Array
-            niz0 = cord.Split(",")
-            s2 = "2,4,7,8,10,15,17,18,18,18,18"
-            niz2 = s2.Split(",")
-            ' The accuracy value picks a zoom from s2, e.g. accuracy 5 gives 15 and accuracy 8
-            ' gives 18.
-            zoom = niz2.GetValue(System.Convert.ToInt32(niz0.GetValue(1).ToString))
-            Me.cordinata_X = niz0.GetValue(2).ToString
-            Me.cordinata_Y = niz0.GetValue(3).ToString
+            Dim replyFields() As String
+            Dim accuracyZooms As String
+            Dim zoomByAccuracy As Array
+            replyFields = cord.Split(",")
+            accuracyZooms = "2,4,7,8,10,15,17,18,18,18,18"
+            zoomByAccuracy = accuracyZooms.Split(",")
+            ' The accuracy value picks a zoom from accuracyZooms, e.g. accuracy 5 gives 15 and
+            ' accuracy 8 gives 18.
+            zoom = zoomByAccuracy.GetValue(System.Convert.ToInt32(replyFields.GetValue(1).ToString))
+            Me.cordinata_X = replyFields.GetValue(2).ToString
+            Me.cordinata_Y = replyFields.GetValue(3).ToString
 
             Call popuni_mapu(zoom, fu.decimalSepTocka(Me.cordinata_X), fu.decimalSepTocka(Me.cordinata_Y))
             Exit Sub
