@@ -30,10 +30,10 @@ Public Class frmGallery_Image
         ' The image is downloaded again on every step. A failed request is shown and leaves the
         ' image, its index and the buttons as they were.
         Try
-            Dim request3 As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(strActual_Image), Net.HttpWebRequest)
-            Dim response3 As Net.HttpWebResponse = CType(request3.GetResponse, Net.HttpWebResponse)
-            newImage = New Bitmap(response3.GetResponseStream)
-            response3.Close()
+            Dim request As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(strActual_Image), Net.HttpWebRequest)
+            Dim response As Net.HttpWebResponse = CType(request.GetResponse, Net.HttpWebResponse)
+            newImage = New Bitmap(response.GetResponseStream)
+            response.Close()
         Catch ex As Exception
             Cursor.Current = Cursors.Default
             Cursor.Hide()
@@ -72,10 +72,10 @@ Public Class frmGallery_Image
         Dim newImage As Image
 
         Try
-            Dim request3 As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(strActual_Image), Net.HttpWebRequest)
-            Dim response3 As Net.HttpWebResponse = CType(request3.GetResponse, Net.HttpWebResponse)
-            newImage = New Bitmap(response3.GetResponseStream)
-            response3.Close()
+            Dim request As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(strActual_Image), Net.HttpWebRequest)
+            Dim response As Net.HttpWebResponse = CType(request.GetResponse, Net.HttpWebResponse)
+            newImage = New Bitmap(response.GetResponseStream)
+            response.Close()
         Catch ex As Exception
             Cursor.Current = Cursors.Default
             Cursor.Hide()
@@ -121,24 +121,24 @@ Public Class frmGallery_Image
 
         Me.commingFromMap = commingFromMap_old
 
-        Dim stringa As String
+        Dim src_back As String
         ' pathDoImg is joined directly with "gallery_image/", so it must end with a slash.
-        stringa = pathDoImg & "gallery_image/back.jpg"
+        src_back = pathDoImg & "gallery_image/back.jpg"
 
-        Dim request2 As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(stringa), Net.HttpWebRequest)
-        Dim response2 As Net.HttpWebResponse = CType(request2.GetResponse, Net.HttpWebResponse)
-        Me.client_back_image = New Bitmap(response2.GetResponseStream)
-        response2.Close()
+        Dim Request_back As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(src_back), Net.HttpWebRequest)
+        Dim Response_back As Net.HttpWebResponse = CType(Request_back.GetResponse, Net.HttpWebResponse)
+        Me.client_back_image = New Bitmap(Response_back.GetResponseStream)
+        Response_back.Close()
 
-        Dim scrA As String = pathDoImg & "gallery_image/navigation_left.jpg"
-        Dim Image_left_src As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(scrA), Net.HttpWebRequest)
-        Dim Response_left As Net.HttpWebResponse = CType(Image_left_src.GetResponse, Net.HttpWebResponse)
+        Dim src_left As String = pathDoImg & "gallery_image/navigation_left.jpg"
+        Dim Request_left As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(src_left), Net.HttpWebRequest)
+        Dim Response_left As Net.HttpWebResponse = CType(Request_left.GetResponse, Net.HttpWebResponse)
         Dim New_Image_left As Image = New Bitmap(Response_left.GetResponseStream)
         Response_left.Close()
 
-        Dim scrB As String = pathDoImg & "gallery_image/navigation_right.jpg"
-        Dim Image_right_src As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(scrB), Net.HttpWebRequest)
-        Dim Response_right As Net.HttpWebResponse = CType(Image_right_src.GetResponse, Net.HttpWebResponse)
+        Dim src_right As String = pathDoImg & "gallery_image/navigation_right.jpg"
+        Dim Request_right As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(src_right), Net.HttpWebRequest)
+        Dim Response_right As Net.HttpWebResponse = CType(Request_right.GetResponse, Net.HttpWebResponse)
         Dim New_Image_right As Image = New Bitmap(Response_right.GetResponseStream)
         Response_right.Close()
 
@@ -169,14 +169,14 @@ Public Class frmGallery_Image
 
         ' At least one image entry is required, because an empty Image_list makes this index
         ' throw.
-        Dim stringa2 As String = Me.Image_list(actual_Image_index).ToString
-        Dim request3 As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(stringa2), Net.HttpWebRequest)
-        Dim response3 As Net.HttpWebResponse = CType(request3.GetResponse, Net.HttpWebResponse)
-        Dim newImage3 As Image = New Bitmap(response3.GetResponseStream)
-        response3.Close()
+        Dim src_first As String = Me.Image_list(actual_Image_index).ToString
+        Dim Request_first As Net.HttpWebRequest = CType(System.Net.WebRequest.Create(src_first), Net.HttpWebRequest)
+        Dim Response_first As Net.HttpWebResponse = CType(Request_first.GetResponse, Net.HttpWebResponse)
+        Dim New_Image_first As Image = New Bitmap(Response_first.GetResponseStream)
+        Response_first.Close()
 
 
-        Me.PictureBox1.Image = newImage3
+        Me.PictureBox1.Image = New_Image_first
         Me.pb_Left.Enabled = False
         Me.pb_Right.Enabled = False
         ' Right starts enabled only when a second image exists.

@@ -16,7 +16,7 @@ Public Class frmGallery_Sound
     Public remoteFileUrl As String
 
     Private hSound As IntPtr = Nothing
-    Private Const SND_SCOPE_PROCESS As Integer = 1
+    Public Const SND_SCOPE_PROCESS As Integer = 1
     Public Selected_AUDIO_FILE As String
     Public commingFromMap As Boolean
 
@@ -80,7 +80,7 @@ Public Class frmGallery_Sound
     Private Sub Play_sound()
 
         ' initialization
-        hSound = CType(System.IntPtr.Zero, IntPtr)
+        hSound = IntPtr.Zero
 
         ' open and play sound 
         SndOpen(Selected_AUDIO_FILE, hSound)
@@ -94,7 +94,7 @@ Public Class frmGallery_Sound
         SndClose(hSound)
         SndStop(SND_SCOPE_PROCESS, hSound)
 
-        hSound = CType(System.IntPtr.Zero, IntPtr)
+        hSound = IntPtr.Zero
     End Sub
 
     Private Sub ListView1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
@@ -119,22 +119,22 @@ Public Class frmGallery_Sound
         Dim Source_back_image = sPath & "gallery_sound/back.jpg"
         ' The images load synchronously from the server, so any network or decode failure throws
         ' out of the constructor.
-        Dim Req_resize_back_image As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(Source_back_image), System.Net.HttpWebRequest)
-        Dim Res_resize_back_image As System.Net.HttpWebResponse = DirectCast(Req_resize_back_image.GetResponse(), System.Net.HttpWebResponse)
-        client_back_image = New System.Drawing.Bitmap(Res_resize_back_image.GetResponseStream())
-        Res_resize_back_image.Close()
+        Dim Req_back_image As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(Source_back_image), System.Net.HttpWebRequest)
+        Dim Res_back_image As System.Net.HttpWebResponse = DirectCast(Req_back_image.GetResponse(), System.Net.HttpWebResponse)
+        client_back_image = New System.Drawing.Bitmap(Res_back_image.GetResponseStream())
+        Res_back_image.Close()
 
-        Dim icon_stop2 = sPath & "gallery_sound/navigation_stop.jpg"
-        Dim reqresizeimage3 As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(icon_stop2), System.Net.HttpWebRequest)
-        Dim resresizeimage3 As System.Net.HttpWebResponse = DirectCast(reqresizeimage3.GetResponse(), System.Net.HttpWebResponse)
-        Dim stop_image As System.Drawing.Image = New System.Drawing.Bitmap(resresizeimage3.GetResponseStream())
-        resresizeimage3.Close()
+        Dim icon_stop = sPath & "gallery_sound/navigation_stop.jpg"
+        Dim req_stop_image As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(icon_stop), System.Net.HttpWebRequest)
+        Dim res_stop_image As System.Net.HttpWebResponse = DirectCast(req_stop_image.GetResponse(), System.Net.HttpWebResponse)
+        Dim stop_image As System.Drawing.Image = New System.Drawing.Bitmap(res_stop_image.GetResponseStream())
+        res_stop_image.Close()
 
-        Dim icon_play2 = sPath & "gallery_sound/navigation_play.jpg"
-        Dim reqresizeimage4 As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(icon_play2), System.Net.HttpWebRequest)
-        Dim resresizeimage4 As System.Net.HttpWebResponse = DirectCast(reqresizeimage4.GetResponse(), System.Net.HttpWebResponse)
-        Dim play_image As System.Drawing.Image = New System.Drawing.Bitmap(resresizeimage4.GetResponseStream())
-        resresizeimage4.Close()
+        Dim icon_play = sPath & "gallery_sound/navigation_play.jpg"
+        Dim req_play_image As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(icon_play), System.Net.HttpWebRequest)
+        Dim res_play_image As System.Net.HttpWebResponse = DirectCast(req_play_image.GetResponse(), System.Net.HttpWebResponse)
+        Dim play_image As System.Drawing.Image = New System.Drawing.Bitmap(res_play_image.GetResponseStream())
+        res_play_image.Close()
 
 
         PictureBox_back_image.Image = client_back_image
@@ -144,20 +144,20 @@ Public Class frmGallery_Sound
 
         Refresh()
 
-        Dim x1 As IO.FileInfo
+        Dim mediaFile As IO.FileInfo
         Dim File As String
         Dim Rec_to_show As ListViewItem
         ' list all files of the location
         For Each File In Split(Media_array_zadnje_prikazane_lokacije, "|", -1, CompareMethod.Binary)
-            x1 = New IO.FileInfo(File)
+            mediaFile = New IO.FileInfo(File)
 
             ' The extension is lowercased, so ".MP3" also matches.
-            If x1.Extension.ToLower = ".mp3" Or x1.Extension.ToLower = ".wav" Then
+            If mediaFile.Extension.ToLower = ".mp3" Or mediaFile.Extension.ToLower = ".wav" Then
                 ' This is a case-sensitive prefix check; names beginning with "tts" are left out.
-                If Not x1.Name.StartsWith("tts") Then
-                    Sound_list.Add(Media_path_zadnje_prikazane_lokacije & x1.Name)
+                If Not mediaFile.Name.StartsWith("tts") Then
+                    Sound_list.Add(Media_path_zadnje_prikazane_lokacije & mediaFile.Name)
                     Rec_to_show = New ListViewItem
-                    Rec_to_show.Text = x1.Name
+                    Rec_to_show.Text = mediaFile.Name
                     Me.ListView1.Items.Add(Rec_to_show)
                 End If
             End If

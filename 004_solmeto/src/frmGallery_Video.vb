@@ -133,34 +133,34 @@ Public Class frmGallery_Video
         'Add any initialization after the InitializeComponent() call.
 
         Dim Source_back_image = vidPath & "gallery_video/back.jpg"
-        Dim Req_resize_back_image As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(Source_back_image), System.Net.HttpWebRequest)
-        Dim Res_resize_back_image As System.Net.HttpWebResponse = DirectCast(Req_resize_back_image.GetResponse(), System.Net.HttpWebResponse)
-        client_back_image = New System.Drawing.Bitmap(Res_resize_back_image.GetResponseStream())
-        Res_resize_back_image.Close()
+        Dim Req_back_image As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(Source_back_image), System.Net.HttpWebRequest)
+        Dim Res_back_image As System.Net.HttpWebResponse = DirectCast(Req_back_image.GetResponse(), System.Net.HttpWebResponse)
+        client_back_image = New System.Drawing.Bitmap(Res_back_image.GetResponseStream())
+        Res_back_image.Close()
 
-        Dim icon_play2 = vidPath & "gallery_video/navigation_play.jpg"
-        Dim reqresizeimage4 As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(icon_play2), System.Net.HttpWebRequest)
-        Dim resresizeimage4 As System.Net.HttpWebResponse = DirectCast(reqresizeimage4.GetResponse(), System.Net.HttpWebResponse)
-        Dim play_image As System.Drawing.Image = New System.Drawing.Bitmap(resresizeimage4.GetResponseStream())
-        resresizeimage4.Close()
+        Dim icon_play = vidPath & "gallery_video/navigation_play.jpg"
+        Dim req_play_image As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(icon_play), System.Net.HttpWebRequest)
+        Dim res_play_image As System.Net.HttpWebResponse = DirectCast(req_play_image.GetResponse(), System.Net.HttpWebResponse)
+        Dim play_image As System.Drawing.Image = New System.Drawing.Bitmap(res_play_image.GetResponseStream())
+        res_play_image.Close()
 
         PictureBox_back_image.Image = client_back_image
 
         pb_Play.Image = play_image
         Refresh()
 
-        Dim x1 As IO.FileInfo
+        Dim mediaFile As IO.FileInfo
         Dim File As String
         Dim Rec_to_show As ListViewItem
         ' list all files of the location
         For Each File In Split(Media_array_zadnje_prikazane_lokacije, "|", -1, CompareMethod.Binary)
-            x1 = New IO.FileInfo(File)
+            mediaFile = New IO.FileInfo(File)
 
             ' The extension is lowercased before comparing, so ".WMV" also matches.
-            If x1.Extension.ToLower = ".mpg" Or x1.Extension.ToLower = ".mpeg" Or x1.Extension.ToLower = ".wmv" Then
-                Video_list.Add(Media_path_zadnje_prikazane_lokacije & x1.Name)
+            If mediaFile.Extension.ToLower = ".mpg" Or mediaFile.Extension.ToLower = ".mpeg" Or mediaFile.Extension.ToLower = ".wmv" Then
+                Video_list.Add(Media_path_zadnje_prikazane_lokacije & mediaFile.Name)
                 Rec_to_show = New ListViewItem
-                Rec_to_show.Text = x1.Name
+                Rec_to_show.Text = mediaFile.Name
                 Me.ListView1.Items.Add(Rec_to_show)
             End If
         Next

@@ -204,15 +204,15 @@ Public Class frmType1
         Dim imaSlika, imaVideo, imaZvuk As Boolean
         tts_file = ""
         For Each File As String In Split(Media_array, "|")
-            Dim x1 As New FileInfo(File)
-            Select Case x1.Extension.ToLower
+            Dim mediaFile As New FileInfo(File)
+            Select Case mediaFile.Extension.ToLower
                 Case ".jpg", ".gif", ".png"
                     imaSlika = True
                 Case ".mpg", ".mpeg", ".wmv"
                     imaVideo = True
                 Case ".mp3", ".wav"
-                    If x1.Name.StartsWith("tts") Then
-                        tts_file = x1.Name
+                    If mediaFile.Name.StartsWith("tts") Then
+                        tts_file = mediaFile.Name
                     Else
                         imaZvuk = True
                     End If
@@ -297,7 +297,7 @@ Public Class frmType1
 
     Private Sub TTS_stop()
         frmGallery_Sound.SndClose(hSound)
-        frmGallery_Sound.SndStop(1, hSound)
+        frmGallery_Sound.SndStop(frmGallery_Sound.SND_SCOPE_PROCESS, hSound)
         hSound = IntPtr.Zero
     End Sub
 
