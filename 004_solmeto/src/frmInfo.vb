@@ -1,8 +1,4 @@
 Imports System.Net
-Imports System.Net.WebRequest
-Imports System.Net.HttpWebRequest
-Imports System.Net.WebResponse
-Imports System.Net.HttpWebResponse
 Public Class frmInfo
     Public idData As String
     Public nazivData As String
@@ -102,7 +98,7 @@ Public Class frmInfo
         ' section.
         If Me.idBannera <> "" Then
 
-            Dim dsBanner As New DataSet
+            Dim dsBanner As DataSet
             Dim gps_info As New appType1.Gps_info
             dsBanner = gps_info.getBannerData(Me.idBannera)
             gps_info.Dispose()
