@@ -346,7 +346,7 @@ Public Class frmSettings
 
         Dim moby As New solmeto.settings.solmeto.www.settings
         Dim ds As DataSet = moby.templates(idKanala)
-        Dim publicRow As DataRow
+        Dim templateRow As DataRow
 
         ' If templateId is not among the rows, the first template is selected. This requires at
         ' least one template.
@@ -356,13 +356,13 @@ Public Class frmSettings
         ' The list is cleared so that switching channels does not append to the previous list.
         cb_GUI.Items.Clear()
 
-        For Each publicRow In ds.Tables(0).Rows
+        For Each templateRow In ds.Tables(0).Rows
 
             Dim myItem As New cmb_Item
-            myItem.text = publicRow(1).ToString
-            myItem.id = publicRow(0)
+            myItem.text = templateRow(1).ToString
+            myItem.id = templateRow(0)
 
-            If publicRow(0).ToString = templateId.ToString Then
+            If templateRow(0).ToString = templateId.ToString Then
                 mode = c
             End If
 
